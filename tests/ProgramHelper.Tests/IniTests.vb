@@ -1,0 +1,38 @@
+Imports ProgramHelper.Utility.Private.Define
+
+Public Class IniTests
+    Private ReadOnly path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"), basPD.SYSTEMINI)
+
+    Sub New()
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(path))
+    End Sub
+
+    <Fact>
+    Sub WritesKeysInTwoSectionsAndReadsThemBack()
+        Assert.True(basCF.pbINIWrite("System", "Folder", "C:\データ", path))
+        Assert.True(basCF.pbINIWrite("History", "Name", "ｱｲｳ", path))
+        Assert.Equal("C:\データ", basCF.psINIReadStr("System", "Folder", path))
+        Assert.Equal("ｱｲｳ", basCF.psINIReadStr("History", "Name", path))
+    End Sub
+
+    <Fact>
+    Sub MissingKeySectionOrFileReadsEmpty()
+        Assert.Equal("", basCF.psINIReadStr("System", "Folder", path))
+        basCF.pbINIWrite("System", "Folder", "a", path)
+        Assert.Equal("", basCF.psINIReadStr("System", "Other", path))
+        Assert.Equal("", basCF.psINIReadStr("Other", "Folder", path))
+    End Sub
+
+    <Fact>
+    Sub WritingAgainReplacesTheValueAndKeepsOtherLines()
+        IO.File.WriteAllText(path, "; note" & vbCrLf & "[System]" & vbCrLf & "Folder = old" & vbCrLf & "Kind=1" & vbCrLf & vbCrLf & "[Other]" & vbCrLf & "Folder=x" & vbCrLf)
+        Assert.True(basCF.pbINIWrite("system", "FOLDER", "new", path))
+        Assert.Equal("; note" & vbCrLf & "[System]" & vbCrLf & "FOLDER=new" & vbCrLf & "Kind=1" & vbCrLf & vbCrLf & "[Other]" & vbCrLf & "Folder=x" & vbCrLf, IO.File.ReadAllText(path))
+        Assert.Equal("new", basCF.psINIReadStr("System", "Folder", path))
+    End Sub
+
+    <Fact>
+    Sub WriteFailsWhenTheFileCannotBeWritten()
+        Assert.False(basCF.pbINIWrite("System", "Folder", "a", IO.Path.Combine(path, "missing", "x.ini")))
+    End Sub
+End Class
