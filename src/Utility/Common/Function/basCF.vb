@@ -766,7 +766,7 @@ REL_EXIT:
 
 
             'キーチェック処理が必要
-            If intKeyType > 0 Then
+            If intKeyType >= 0 Then
                 Dim strMoji As String = "" '対象文字列
                 Dim strOne As String '１文字
                 For i = 0 To Len(objCtrl.Text) - 1
