@@ -15,16 +15,15 @@ Module Ui
     End Sub
 
     ''' <summary>
-    ''' Starts a timer that hands the first open form matching find to reply, once. Dispose it
-    ''' after the call that shows the form.
+    ''' Starts a timer that hands the first shown form matching find to reply at each tick, so
+    ''' reply must close it. Dispose the timer after the call that shows the form.
     ''' </summary>
     Function Answer(find As Func(Of Form, Boolean), reply As Action(Of Form)) As Timer
         Dim t As New Timer With {.Interval = 100}
         AddHandler t.Tick,
             Sub()
-                Dim f = Application.OpenForms.Cast(Of Form)().ToList().FirstOrDefault(find)
+                Dim f = Application.OpenForms.Cast(Of Form)().ToList().FirstOrDefault(Function(x) x.Visible AndAlso find(x))
                 If f IsNot Nothing Then
-                    t.Stop()
                     reply(f)
                 End If
             End Sub
