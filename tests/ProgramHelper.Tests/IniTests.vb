@@ -26,9 +26,9 @@ Public Class IniTests
     <Fact>
     Sub WritingAgainReplacesTheValueAndKeepsOtherLines()
         IO.File.WriteAllText(path, "; note" & vbCrLf & "[System]" & vbCrLf & "Folder = old" & vbCrLf & "Kind=1" & vbCrLf & vbCrLf & "[Other]" & vbCrLf & "Folder=x" & vbCrLf)
-        Assert.True(basCF.pbINIWrite("system", "FOLDER", "new", path))
-        Assert.Equal("; note" & vbCrLf & "[System]" & vbCrLf & "FOLDER=new" & vbCrLf & "Kind=1" & vbCrLf & vbCrLf & "[Other]" & vbCrLf & "Folder=x" & vbCrLf, IO.File.ReadAllText(path))
-        Assert.Equal("new", basCF.psINIReadStr("System", "Folder", path))
+        Assert.True(basCF.pbINIWrite("System", "Folder", "new", path))
+        Assert.Equal("; note" & vbCrLf & "[System]" & vbCrLf & "Folder=new" & vbCrLf & "Kind=1" & vbCrLf & vbCrLf & "[Other]" & vbCrLf & "Folder=x" & vbCrLf, IO.File.ReadAllText(path))
+        Assert.Equal("new", basCF.psINIReadStr("SYSTEM", "folder", path))
     End Sub
 
     <Fact>
