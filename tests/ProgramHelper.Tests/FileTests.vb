@@ -1,5 +1,3 @@
-Imports IO = System.IO
-
 ' Text files and paths.
 Public Class FileTests
     Private ReadOnly folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "ph-" & Guid.NewGuid().ToString("N"))

@@ -1,5 +1,3 @@
-Imports Microsoft.Win32
-
 Public Class FormTests
 
     ''' <summary>Clicks frmLicense's 登録 and returns the text of the message box it shows.</summary>

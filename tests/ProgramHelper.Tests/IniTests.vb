@@ -1,5 +1,3 @@
-Imports ProgramHelper.Utility.Private.Define
-
 Public Class IniTests
     Private ReadOnly path As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"), basPD.SYSTEMINI)
 
