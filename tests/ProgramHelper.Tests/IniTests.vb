@@ -7,10 +7,16 @@ Public Class IniTests
 
     <Fact>
     Sub WritesKeysInTwoSectionsAndReadsThemBack()
-        Assert.True(basCF.pbINIWrite("System", "Folder", "C:\データ", path))
-        Assert.True(basCF.pbINIWrite("History", "Name", "ｱｲｳ", path))
-        Assert.Equal("C:\データ", basCF.psINIReadStr("System", "Folder", path))
-        Assert.Equal("ｱｲｳ", basCF.psINIReadStr("History", "Name", path))
+        Dim japanese As String = IO.Path.Combine(IO.Path.GetDirectoryName(path), "データ", "設定.ini")
+        IO.Directory.CreateDirectory(IO.Path.GetDirectoryName(japanese))
+        Dim box As String = Nothing
+        Using CloseMessageBox(Sub(text) box = text)
+            Assert.True(basCF.pbINIWrite("システム", "名前", "ヘルパー", japanese))
+            Assert.True(basCF.pbINIWrite("History", "Name", "ｱｲｳ", japanese))
+            Assert.Equal("ヘルパー", basCF.psINIReadStr("システム", "名前", japanese))
+            Assert.Equal("ｱｲｳ", basCF.psINIReadStr("History", "Name", japanese))
+        End Using
+        Assert.Null(box)
     End Sub
 
     <Fact>

@@ -9,8 +9,8 @@ Public Class basCF
     ''' Auto uses the Unicode entry point; WritePrivateProfileString below has no Auto and uses the
     ''' ANSI one.
     ''' </summary>
-    Public Declare Auto Function GetPrivateProfileString Lib "KERNEL32.DLL" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpDefault As String, ByVal lpReturnedString As System.Text.StringBuilder, ByVal nSize As Int32, ByVal lpFileName As String) As Int32
-    Public Declare Function WritePrivateProfileString Lib "KERNEL32.DLL" (ByVal lpAppName As String, ByVal lpKeyName As String, ByVal lpString As String, ByVal lpFileName As String) As Int32
+    Public Declare Auto Function GetPrivateProfileString Lib "KERNEL32.DLL" (<MarshalAs(UnmanagedType.LPTStr)> ByVal lpAppName As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpKeyName As String, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpDefault As String, ByVal lpReturnedString As System.Text.StringBuilder, ByVal nSize As Int32, <MarshalAs(UnmanagedType.LPTStr)> ByVal lpFileName As String) As Int32
+    Public Declare Function WritePrivateProfileString Lib "KERNEL32.DLL" (<MarshalAs(UnmanagedType.LPStr)> ByVal lpAppName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpKeyName As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpString As String, <MarshalAs(UnmanagedType.LPStr)> ByVal lpFileName As String) As Int32
 #End Region
 #Region "共通関数"
     ''' <summary>
