@@ -105,13 +105,8 @@ int GetPrivateProfileString(const char *section, const char *key, const char *de
     size_t n;
     if (size <= 0)
         return 0;
-    if (buf != NULL) {
+    if (buf != NULL)
         find_key(buf, section, key, &key_line, &key_end, &value, &value_end);
-        if (key_line == NULL) {
-            value = def;
-            value_end = def + strlen(def);
-        }
-    }
     n = (size_t)(value_end - value);
     if (n > (size_t)size - 1)
         n = (size_t)size - 1;
