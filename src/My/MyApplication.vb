@@ -26,7 +26,7 @@ Namespace My
         ''' closed.
         ''' </summary>
         Private Sub MyApplication_UnhandledException(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.UnhandledExceptionEventArgs) Handles Me.UnhandledException
-            MessageBox.Show(Global.ProgramHelper.Utility.Common.[Function].basCF.psGetErrorText(""), "Error")
+            MessageBox.Show(Global.ProgramHelper.Utility.Common.[Function].basCF.psGetErrorText(e.Exception.Message), "Error")
         End Sub
 
     End Class

@@ -57,12 +57,14 @@ Public Class GridTests
 
     <Fact>
     Sub RowsMoveUpAndDownButNotPastTheEnds()
+        grid.Item(1, 1).Value = "B,1"
+        grid.Item(1, 2).Value = "B,2"
         Assert.False(basCF.pbGridUpRow(grid, 0))
         Assert.False(basCF.pbGridDownRow(grid, 2))
         Assert.True(basCF.pbGridUpRow(grid, 1))
-        Assert.Equal("A1,,C1|A0,B0,C0|A2,B2,C2", Rows())
+        Assert.Equal("A1,B,1,C1|A0,B0,C0|A2,B,2,C2", Rows())
         Assert.True(basCF.pbGridDownRow(grid, 1, 2))
-        Assert.Equal("A1,,C1|A2,B2,C2|A0,B0,C0", Rows())
+        Assert.Equal("A1,B,1,C1|A2,B,2,C2|A0,B0,C0", Rows())
         Assert.Equal(2, grid.CurrentCell.RowIndex)
     End Sub
 

@@ -1043,6 +1043,7 @@ FUNC_EXIT:
         Dim blnReturn As Boolean = False
         Try
             Dim strUpLine As String '作業用テキスト
+            Dim i As Integer '列
 
 
             If intRow < objGrid.RowCount Then
@@ -1053,14 +1054,16 @@ FUNC_EXIT:
                     'カレントセルを先頭に移動
                     objGrid.CurrentCell = objGrid.Item(0, intRow)
 
-                    '移動前行
-                    Dim strDpLine As String = psGridCopyRow(objGrid, intRow)
-                    '移動後行取得
-                    strUpLine = psGridCopyRow(objGrid, intRow - 1)
-                    '移動後行に移動前行を設定
-                    pbGridPasteRow(objGrid, strUpLine, intRow)
-                    '移動前行に移動後行を設定
-                    pbGridPasteRow(objGrid, strDpLine, intRow - 1)
+                    For i = 0 To objGrid.ColumnCount - 1
+                        '移動前セル
+                        Dim strDpLine As String = psGridCopyRow(objGrid, intRow, i, i)
+                        '移動後セル取得
+                        strUpLine = psGridCopyRow(objGrid, intRow - 1, i, i)
+                        '移動後セルに移動前セルを設定
+                        objGrid.Item(i, intRow).Value = strUpLine
+                        '移動前セルに移動後セルを設定
+                        objGrid.Item(i, intRow - 1).Value = strDpLine
+                    Next
                     'カレントセルを移動後位置に移動
                     objGrid.CurrentCell = objGrid.Item(intCol, intRow - 1)
                     blnReturn = True
@@ -1162,6 +1165,7 @@ FUNC_EXIT:
 
         Try
             Dim strDnLine As String '作業用テキスト
+            Dim i As Integer '列
 
 
 
@@ -1180,14 +1184,16 @@ FUNC_EXIT:
 
                     'カレントセルを先頭に移動
                     objGrid.CurrentCell = objGrid.Item(0, intRow)
-                    '移動前行
-                    Dim strDpLine As String = psGridCopyRow(objGrid, intRow)
-                    '移動後行取得
-                    strDnLine = psGridCopyRow(objGrid, intRow + 1)
-                    '移動後行に移動前行を設定
-                    pbGridPasteRow(objGrid, strDnLine, intRow)
-                    '移動前行に移動後行を設定
-                    pbGridPasteRow(objGrid, strDpLine, intRow + 1)
+                    For i = 0 To objGrid.ColumnCount - 1
+                        '移動前セル
+                        Dim strDpLine As String = psGridCopyRow(objGrid, intRow, i, i)
+                        '移動後セル取得
+                        strDnLine = psGridCopyRow(objGrid, intRow + 1, i, i)
+                        '移動後セルに移動前セルを設定
+                        objGrid.Item(i, intRow).Value = strDnLine
+                        '移動前セルに移動後セルを設定
+                        objGrid.Item(i, intRow + 1).Value = strDpLine
+                    Next
                     'カレントセルを移動後位置に移動
                     objGrid.CurrentCell = objGrid.Item(intCol, intRow + 1)
                     blnReturn = True
