@@ -97,7 +97,7 @@ Public Class basCF
             apMutex.WaitOne(60000, False) '他プロセスで呼ばれた場合は待たされる
 
             If Not System.IO.Directory.Exists(System.IO.Path.GetPathRoot(strPath)) Then
-                intRet = -3
+                intRet = ProgramHelper.Utility.Common.Define.basCD.ERR_DRIVE_NOTHING
                 'フォルダ作成不可
                 GoTo FUNC_EXIT
             ElseIf System.IO.File.Exists(strPath) Then
@@ -105,7 +105,7 @@ Public Class basCF
                     GoTo CRE
                 Else
                     '読み取り専用属性
-                    intRet = -4
+                    intRet = ProgramHelper.Utility.Common.Define.basCD.ERR_FILE_READONLY
                     GoTo FUNC_EXIT
                 End If
             ElseIf Not System.IO.Directory.Exists(strPath) Then
@@ -144,7 +144,7 @@ FUNC_EXIT:
         Try
 
             If Not System.IO.Directory.Exists(System.IO.Path.GetPathRoot(strPath)) Then
-                intRet = -3
+                intRet = ProgramHelper.Utility.Common.Define.basCD.ERR_DRIVE_NOTHING
                 'フォルダ作成不可
                 GoTo FUNC_EXIT
             End If
