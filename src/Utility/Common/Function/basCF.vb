@@ -358,7 +358,7 @@ FUNC_EXIT:
             strRet = sj.GetString(bys, intStart - 1, intByte)
             ' When the re-encoded length differs from intByte, the cut is taken to have split a
             ' two-byte character, and one byte fewer is decoded.
-            If System.Text.Encoding.GetEncoding("Shift_JIS").GetByteCount(strRet) <> intByte Then
+            If sj.GetByteCount(strRet) <> intByte Then
                 strRet = sj.GetString(bys, intStart - 1, intByte - 1)
             End If
 
@@ -407,16 +407,14 @@ FUNC_EXIT:
         Dim i As Integer = 0
         Dim blnError As Boolean = False
         Try
-            Dim intCnt As Integer = 0
 
             For Each frmD In My.Application.OpenForms
 
                 If frmD.Name <> frmMain.Name Then
                     frmList.Add(frmD)
-                    intCnt = intCnt + 1
                 End If
             Next
-            For i = 0 To frmList.ToArray.Length - 1
+            For i = 0 To frmList.Count - 1
                 frmList(i).Close()
                 frmList(i).Dispose()
             Next
@@ -617,8 +615,7 @@ REL_EXIT:
                     If TypeOf hC Is RadioButton Then
                         hR = DirectCast(hC, RadioButton)
                         If hR.Checked = True Then
-                            Dim intVal As Integer = Val(hC.Name.Replace(strName, ""))
-                            intIdx = intVal
+                            intIdx = Val(hC.Name.Replace(strName, ""))
                             Exit For
                         End If
                     End If
