@@ -18,7 +18,7 @@ Public Class basPD
         ''' <summary>
         ''' FIX takes 1.
         ''' </summary>
-        [NOW] = (0)
+        [NOW] = 0
         FIX
     End Enum
 
