@@ -497,7 +497,7 @@ FUNC_EXIT:
     Public Shared Function pbEnterFocusMove(ByVal objCtrl As System.Windows.Forms.Form, Optional ByVal e As System.Windows.Forms.KeyEventArgs = Nothing) As Boolean
         ' Moves focus as Tab would when Enter is pressed. Shift+Enter goes back, and a call with e
         ' Nothing goes forward. Returns True only when focus moved; other keys do nothing.
-        Dim blnShift As Boolean '呼出し方向 True:順送り、False:逆転送り
+        Dim blnForward As Boolean '呼出し方向 True:順送り、False:逆転送り
         Dim blnMove As Boolean '文書内で使用しない場合True
         Dim bln As Boolean = False
         Try
@@ -519,19 +519,19 @@ FUNC_EXIT:
             End If
 
             If IsNothing(e) Then
-                blnShift = True
+                blnForward = True
                 blnMove = True
             ElseIf e.KeyCode = System.Windows.Forms.Keys.Enter Then
                 '次の入力項目に移動
                 '↓シフト状態？
-                blnShift = Not (e.Modifiers = System.Windows.Forms.Keys.Shift)
+                blnForward = Not (e.Modifiers = System.Windows.Forms.Keys.Shift)
                 blnMove = True
             End If
 
             If blnMove = True Then
                 ' Arguments: direction, TabStop controls only, nested containers included, wrap
                 ' around at the end.
-                objCtrl.SelectNextControl(objCtrl.ActiveControl, blnShift, True, True, True)
+                objCtrl.SelectNextControl(objCtrl.ActiveControl, blnForward, True, True, True)
                 ' Selecting all text lets the next keystroke replace the old value.
                 If TypeOf objCtrl.ActiveControl Is System.Windows.Forms.TextBox Then
                     DirectCast(objCtrl.ActiveControl, System.Windows.Forms.TextBox).SelectAll()
