@@ -1092,7 +1092,7 @@ FUNC_EXIT:
         Try
 
             Dim i As Integer '行
-            Dim a As Integer '列
+            Dim intEnd As Integer '列
 
             Dim j As Integer '列　貼り付け
 
@@ -1109,12 +1109,12 @@ FUNC_EXIT:
                     Dim strMoveLine() As String
                     strMoveLine = strText.Split(","c)
                     '貼り付け終点列
-                    a = objGrid.ColumnCount - 1
-                    If a > intSta + (strMoveLine.Length - 1) Then
+                    intEnd = objGrid.ColumnCount - 1
+                    If intEnd > intSta + (strMoveLine.Length - 1) Then
                         '配列より終点列大きい場合
-                        a = intSta + (strMoveLine.Length - 1)
+                        intEnd = intSta + (strMoveLine.Length - 1)
                     End If
-                    For i = intSta To a
+                    For i = intSta To intEnd
                         If intRow = -1 Then
                             'top左
                             If i = -1 Then
